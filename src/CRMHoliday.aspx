@@ -1,5 +1,5 @@
 <%@ Page Language="VB" AutoEventWireup="false" MasterPageFile="~/CRM/CRMHome.master"
-    CodeFile="CRMHoliday.aspx.vb" Inherits="CRM_CRMHoliday" trace="false" %>
+    CodeBehind="CRMHoliday.aspx.vb" Inherits="CRM_CRMHoliday" trace="false" %>
 
 <asp:Content ID="Content1" ContentPlaceHolderID="head" runat="Server" EnableViewState="true">
 
