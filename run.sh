@@ -14,6 +14,7 @@ done
 if [ ${#missing[@]} -gt 0 ]; then
     apt-get update && DEBIAN_FRONTEND=noninteractive apt-get install -y "${missing[@]}"
 fi
+(cd "$src" && npm install --no-audit --no-fund)
 dotnet build "$src/App.vbproj"
 
 [ "${1:-}" != test ] || rm -f "$src/App_Data/crm.db"
