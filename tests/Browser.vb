@@ -43,6 +43,12 @@ Public Class Browser
         Return Keep(_client.PostAsync(Address, New FormUrlEncodedContent(fields)).Result)
     End Function
 
+    ''' <summary>The text of the holiday list as the page last showed it, tags left out.</summary>
+    Public Function Holidays() As String
+        Dim list As String = Regex.Match(Html, "CRMHolidayDtls"" [^>]*>(.*?)<div id=""ContentPlaceHolder1_divBackground""", RegexOptions.Singleline).Groups(1).Value
+        Return Regex.Replace(WebUtility.HtmlDecode(Regex.Replace(list, "<[^>]*>", " ")), "\s+", " ").Trim()
+    End Function
+
     Private Function Keep(ByVal response As HttpResponseMessage) As String
         response.EnsureSuccessStatusCode()
         Address = response.RequestMessage.RequestUri
