@@ -119,8 +119,8 @@ Partial Public Class CRM_CRMHoliday
             strBuild.AppendLine("</tr>")
             strBuild.AppendLine("</thead>")
             Dim i As Integer = 0
+            strBuild.AppendLine("<tbody>")
             For Each _drPat As DataRow In _dtHoliday.Rows
-                strBuild.AppendLine("<tbody>")
                 strBuild.AppendLine("<tr >")
                 strBuild.AppendLine("<td style='width:10%;' class='crmtd1 CrmTdBorder '>")
                 ' The serial number is display-only and 1-based; rows are keyed by date and clinic
@@ -141,13 +141,14 @@ Partial Public Class CRM_CRMHoliday
                 Else
                     strBuild.AppendLine("")
                 End If
+                strBuild.AppendLine("</div>")
+                strBuild.AppendLine("</td>")
                 strBuild.AppendLine("<td style='width: 35%;' class='crmtddiv CRMFontColor CrmTdBorder' >")
                 If Not IsDBNull(_drPat("USC_NAME")) Then
                     strBuild.AppendLine(EncodeCell(_drPat("USC_NAME")))
                 Else
                     strBuild.AppendLine("")
                 End If
-                strBuild.AppendLine("</div>")
                 strBuild.AppendLine("</td>")
                 strBuild.AppendLine("<td class='CrmTdBorder' style='width: 5%;' >")
                 ' data-slno holds the holiday date and data-desc the clinic code; together they
@@ -157,9 +158,9 @@ Partial Public Class CRM_CRMHoliday
                 strBuild.AppendLine("<td class='CrmTdBorder' style='width: 5%;' >")
                 strBuild.AppendLine("<img id='btndelete'  src='../img/Clear.png' alt='Clear img' style='padding: 1px; margin-top: 1px;'  class='NewButton deletebtn ' data-slno='" & EncodeCell(_drPat("HOD_DATE")) & "' data-desc='" & EncodeCell(_drPat("HOC_MHCODE")) & "' > <input type='hidden' runat='server' id='hdnHoddate' value='" & EncodeCell(_drPat("HOC_MHCODE")) & "'  />   ")
                 strBuild.AppendLine("</td>")
+                strBuild.AppendLine("</tr>")
             Next
             strBuild.AppendLine("</tbody>")
-            strBuild.AppendLine("</tr>")
             strBuild.AppendLine("</table>")
             CRMHolidayDtls.InnerHtml = strBuild.ToString()
         Else
