@@ -12,8 +12,7 @@ Partial Public Class CRM_CRMHoliday
     ''' session.
     ''' </summary>
     Protected Sub Page_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
-        Dim _chksession As New GenFunction
-        _chksession.CheckCRMSession()
+        _genFun.CheckCRMSession()
         ' Order matters: the holiday list reads the selected clinic and year, so both lists must
         ' be filled first.
         If Not IsPostBack Then
@@ -81,10 +80,8 @@ Partial Public Class CRM_CRMHoliday
     ''' delete and filter change.
     ''' </summary>
     Sub FillHolidayRepeater()
-        Dim _holidaybll As New CrmBLL
         Dim CrmHolidaydto As CrmHolidayDto
         Dim _dtHoliday As DataTable
-        Dim _genFun As New GenFunction
 
         CrmHolidaydto = New CrmHolidayDto()
         CrmHolidaydto.US_CODE = Session("UserCode")
@@ -181,7 +178,6 @@ Partial Public Class CRM_CRMHoliday
     End Function
 
     Protected Sub BTedit_ServerClick(ByVal sender As Object, ByVal e As EventArgs) Handles BTedit.ServerClick
-        Dim _holidaybll As New CrmBLL
         Dim CrmHolidaydto As CrmHolidayDto
         Dim _dtHoliday As DataTable
         CrmHolidaydto = New CrmHolidayDto()
@@ -213,7 +209,6 @@ Partial Public Class CRM_CRMHoliday
     End Sub
 
     Protected Sub btnSave_Click(ByVal sender As Object, ByVal e As EventArgs) Handles btnSave.Click
-        Dim _holidaybll As New CrmBLL
         Dim CrmHolidaydto As New CrmHolidayDto
         Dim _dtDept As DataTable
         Dim _HodDate As DateTime
@@ -273,7 +268,6 @@ Partial Public Class CRM_CRMHoliday
         FillHolidayRepeater()
     End Sub
     Protected Sub BTdelete_ServerClick(ByVal sender As Object, ByVal e As EventArgs) Handles BTdelete.ServerClick
-        Dim _holidaybll As New CrmBLL
         Dim CrmHolidaydto As New CrmHolidayDto
         CrmHolidaydto.US_CODE = Session("UserCode")
 
