@@ -30,7 +30,7 @@ Partial Public Class CRM_CRMHoliday
     Private Sub Fillyear()
         Dim year As String
         For i As Integer = -5 To 5
-            year = CDate(Date.Now.AddYears(i).ToString()).Year
+            year = Date.Now.AddYears(i).Year
             ddlyear.Items.Add(New ListItem(year, year))
         Next
         ' The current year is always in the list (offset 0), so this selection always matches an
@@ -85,8 +85,6 @@ Partial Public Class CRM_CRMHoliday
 
         CrmHolidaydto = New CrmHolidayDto()
         CrmHolidaydto.US_CODE = Session("UserCode")
-        CrmHolidaydto.HOC_MHCODE = ddlClinic.SelectedValue
-        CrmHolidaydto.year = ddlyear.SelectedValue
         CrmHolidaydto.HOC_MHCODE = ddlClinic.SelectedValue
         CrmHolidaydto.year = ddlyear.SelectedValue
         _dtHoliday = _holidaybll.GetHoliday(CrmHolidaydto)
@@ -231,7 +229,6 @@ Partial Public Class CRM_CRMHoliday
             End If
         End If
 
-        CrmHolidaydto.HOD_DATE = txtdate.Value
         ' The text is read day first, so 05/03/yyyy is the 5th of the third month.
         _genFun.ConvertToDate(txtdate.Value, _HodDate, "dd/MM/yyyy")
         CrmHolidaydto.HOD_DATE = _HodDate
@@ -247,9 +244,7 @@ Partial Public Class CRM_CRMHoliday
         If hdflag.Value = 1 Then
             CrmHolidaydto.flag = 1
         End If
-        Dim _Resullt As String = ""
-        _Resullt = Me._holidaybll.SaveHoliday(CrmHolidaydto)
-        If _Resullt = True Then
+        If _holidaybll.SaveHoliday(CrmHolidaydto) Then
             ' Points the filter at the saved clinic so the refreshed list shows the new or changed
             ' row.
             ddlClinic.SelectedValue = ddlhospital.SelectedValue
@@ -277,9 +272,7 @@ Partial Public Class CRM_CRMHoliday
         CrmHolidaydto.flag = 2
         _genFun.RunScript(Me, "ShowError('Info','Deleted');", False)
 
-        Dim _Resullt As String = ""
-        _Resullt = Me._holidaybll.SaveHoliday(CrmHolidaydto)
-        If _Resullt = True Then
+        If _holidaybll.SaveHoliday(CrmHolidaydto) Then
             _genFun.RunScript(Me, "ShowError('Info','Data Deleted Successfully');", False)
         Else
             _genFun.RunScript(Me, "ShowError('Error','Error on Deleting');", True)
