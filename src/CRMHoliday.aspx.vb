@@ -115,7 +115,7 @@ Partial Public Class CRM_CRMHoliday
             strBuild.AppendLine("</thead>")
             Dim i As Integer = 0
             strBuild.AppendLine("<tbody>")
-            For Each _drPat As DataRow In _dtHoliday.Rows
+            For Each _drHoliday As DataRow In _dtHoliday.Rows
                 strBuild.AppendLine("<tr >")
                 strBuild.AppendLine("<td style='width:10%;' class='crmtd1 CrmTdBorder '>")
                 ' The serial number is display-only and 1-based; rows are keyed by date and clinic
@@ -125,22 +125,22 @@ Partial Public Class CRM_CRMHoliday
                 strBuild.AppendLine("</td>")
                 strBuild.AppendLine("<td style='width: 20%;' class='CrmTdBorder'>")
                 strBuild.AppendLine("<div class='crmtddiv CRMFontColor' >")
-                strBuild.AppendLine(EncodeCell(_drPat("HOD_DATE")))
+                strBuild.AppendLine(EncodeCell(_drHoliday("HOD_DATE")))
                 strBuild.AppendLine("</div>")
                 strBuild.AppendLine("</td>")
                 strBuild.AppendLine("<td style='width: 25%;' class='CrmTdBorder'>")
                 strBuild.AppendLine("<div class='crmtddiv CRMFontColor' >")
 
-                If Not IsDBNull(_drPat("HOC_DESC")) Then
-                    strBuild.AppendLine(EncodeCell(_drPat("HOC_DESC")))
+                If Not IsDBNull(_drHoliday("HOC_DESC")) Then
+                    strBuild.AppendLine(EncodeCell(_drHoliday("HOC_DESC")))
                 Else
                     strBuild.AppendLine("")
                 End If
                 strBuild.AppendLine("</div>")
                 strBuild.AppendLine("</td>")
                 strBuild.AppendLine("<td style='width: 35%;' class='crmtddiv CRMFontColor CrmTdBorder' >")
-                If Not IsDBNull(_drPat("USC_NAME")) Then
-                    strBuild.AppendLine(EncodeCell(_drPat("USC_NAME")))
+                If Not IsDBNull(_drHoliday("USC_NAME")) Then
+                    strBuild.AppendLine(EncodeCell(_drHoliday("USC_NAME")))
                 Else
                     strBuild.AppendLine("")
                 End If
@@ -148,10 +148,10 @@ Partial Public Class CRM_CRMHoliday
                 strBuild.AppendLine("<td class='CrmTdBorder' style='width: 5%;' >")
                 ' data-slno holds the holiday date and data-desc the clinic code; together they
                 ' are the key that edit and delete send back.
-                strBuild.AppendLine(" <img id='btnedit'  src='../Img/edit.png' alt='Edit img' style='padding: 1px; margin-top: 1px;'  class='NewButton editbtn' data-slno='" & EncodeCell(_drPat("HOD_DATE")) & "' data-desc='" & EncodeCell(_drPat("HOC_MHCODE")) & "'> <input type='hidden' runat='server' id='hdnhocdesc' value='" & EncodeCell(_drPat("HOC_MHCODE")) & "'  /> ")
+                strBuild.AppendLine(" <img id='btnedit'  src='../Img/edit.png' alt='Edit img' style='padding: 1px; margin-top: 1px;'  class='NewButton editbtn' data-slno='" & EncodeCell(_drHoliday("HOD_DATE")) & "' data-desc='" & EncodeCell(_drHoliday("HOC_MHCODE")) & "'> <input type='hidden' runat='server' id='hdnhocdesc' value='" & EncodeCell(_drHoliday("HOC_MHCODE")) & "'  /> ")
                 strBuild.AppendLine("</td>")
                 strBuild.AppendLine("<td class='CrmTdBorder' style='width: 5%;' >")
-                strBuild.AppendLine("<img id='btndelete'  src='../img/Clear.png' alt='Clear img' style='padding: 1px; margin-top: 1px;'  class='NewButton deletebtn ' data-slno='" & EncodeCell(_drPat("HOD_DATE")) & "' data-desc='" & EncodeCell(_drPat("HOC_MHCODE")) & "' > <input type='hidden' runat='server' id='hdnHoddate' value='" & EncodeCell(_drPat("HOC_MHCODE")) & "'  />   ")
+                strBuild.AppendLine("<img id='btndelete'  src='../img/Clear.png' alt='Clear img' style='padding: 1px; margin-top: 1px;'  class='NewButton deletebtn ' data-slno='" & EncodeCell(_drHoliday("HOD_DATE")) & "' data-desc='" & EncodeCell(_drHoliday("HOC_MHCODE")) & "' > <input type='hidden' runat='server' id='hdnHoddate' value='" & EncodeCell(_drHoliday("HOC_MHCODE")) & "'  />   ")
                 strBuild.AppendLine("</td>")
                 strBuild.AppendLine("</tr>")
             Next
@@ -208,7 +208,7 @@ Partial Public Class CRM_CRMHoliday
 
     Protected Sub btnSave_Click(ByVal sender As Object, ByVal e As EventArgs) Handles btnSave.Click
         Dim CrmHolidaydto As New CrmHolidayDto
-        Dim _dtDept As DataTable
+        Dim _dtHoliday As DataTable
         Dim _HodDate As DateTime
 
         CrmHolidaydto.US_CODE = Session("UserCode")
@@ -222,8 +222,8 @@ Partial Public Class CRM_CRMHoliday
         ' Flag 0 means add: an existing row with the same date and clinic is rejected as a
         ' duplicate.
         If hdflag.Value = 0 Then
-            _dtDept = _holidaybll.GetHolidayDetails(CrmHolidaydto)
-            If _dtDept.Rows.Count > 0 Then
+            _dtHoliday = _holidaybll.GetHolidayDetails(CrmHolidaydto)
+            If _dtHoliday.Rows.Count > 0 Then
                 _genFun.RunScript(Me, "ShowError('Warning','Date Already Exist');", False)
                 Exit Sub
             End If
